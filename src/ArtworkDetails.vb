@@ -19,9 +19,12 @@ Public Class ArtworkDetails
         'Request to the web service the artwork's details.
         Dim iReturnFlags As Integer = -1
         Dim webArtwork As New MelvaTec.WS.MelvaTec()
+        webArtwork.Url = Constants.MelvaTecURL
+        webArtwork.Proxy = [Global].Proxy(Nothing)
+        webArtwork.Credentials = [Global].Credentials(Nothing)
         ' The proxy is passed as the async state so HandleDetails can end the call on the same
         ' instance.
-        webArtwork.BeginArtworkDetails([Global].Settings.Configuration.Username, [Global].Settings.Configuration.PublisherName, Artwork.ArtworkId, iReturnFlags, AddressOf HandleDetails, webArtwork)
+        webArtwork.BeginArtworkDetails([Global].Settings.Configuration.Username, [Global].Settings.Configuration.Password, Artwork.ArtworkId, iReturnFlags, AddressOf HandleDetails, webArtwork)
 
         'Loading the preview to have standard loading management in case of crash and overwriting issues
         DownloadQueue.Instance.Download(Artwork.PreviewURL, Me, Nothing, AddressOf HandlePreviewStart, AddressOf HandlePreviewProgress, AddressOf HandlePreviewError, AddressOf HandlePreviewDone, AddressOf HandlePreviewCleanup)

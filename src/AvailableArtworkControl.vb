@@ -176,14 +176,14 @@ Public Class AvailableArtworkControl
 
             Dim adf As MelvaTecFile = CType(htListItemArtwork(lviSelected), MelvaTecFile)
             Dim wsSetNameOverride As New MelvaTec.WS.MelvaTec
-            wsSetNameOverride.Url = "https://live.downloads.example/DownloadService/Service.asmx"
+            wsSetNameOverride.Url = Constants.MelvaTecURL
             wsSetNameOverride.Proxy = Proxy(Nothing)
             wsSetNameOverride.Credentials = Credentials(Nothing)
 
             ' remember what we need to know at the end of the call to the web service
             Dim nod As NameOverrideData = New NameOverrideData(wsSetNameOverride, lvi, adf, txtEdit.Text)
 
-            wsSetNameOverride.BeginSetArtworkFilenameOverride(Settings.Configuration.Username, Settings.Configuration.Password, adf.ArtworkId, txtEdit.Text, New AsyncCallback(AddressOf NameOverridden), nod)
+            wsSetNameOverride.BeginSetArtworkFilenameOverride([Global].Settings.Configuration.Username, [Global].Settings.Configuration.Password, adf.ArtworkId, txtEdit.Text, New AsyncCallback(AddressOf NameOverridden), nod)
 
             ' The box closes at once; the row text changes only when the service call returns.
             txtEdit.Visible = False
@@ -216,13 +216,13 @@ Public Class AvailableArtworkControl
 
         Dim parentForm As MainForm = CType(Me.Parent, MainForm)
         Dim wsAvailableArtwork As New MelvaTec.WS.MelvaTec
-        wsAvailableArtwork.Url = "https://live.downloads.example/DownloadService/Service.asmx"
+        wsAvailableArtwork.Url = Constants.MelvaTecURL
         wsAvailableArtwork.Proxy = Proxy(Nothing)
         wsAvailableArtwork.Credentials = Credentials(Nothing)
 
         ' execute the web service method (asynchronously)
         Dim iMaxResults As Integer = -1
-        wsAvailableArtwork.BeginAvailableArtwork(Settings.Configuration.Username, Settings.Configuration.Password, txtArtworkId.Text, txtPassword.Text, "", Not cbCollected.Checked, cbSameSource.Checked, iMaxResults, New AsyncCallback(AddressOf RequestDone), wsAvailableArtwork)
+        wsAvailableArtwork.BeginAvailableArtwork([Global].Settings.Configuration.Username, [Global].Settings.Configuration.Password, txtArtworkId.Text, txtPassword.Text, "", Not cbCollected.Checked, cbSameSource.Checked, iMaxResults, New AsyncCallback(AddressOf RequestDone), wsAvailableArtwork)
     End Sub
 
     Private Sub RequestDone(ByVal result As System.IAsyncResult)

@@ -7,8 +7,8 @@ Public Class Constants
 
     Public Const ConfigPath As String = "Config.xml"
 
-    Public Const AppVersionURL As String = "http://www.versions.example/CoApplicationVersion/ApplicationVersion.asmx"
-    Public Const MelvaTecURL As String = "https://live.service.example/AsMelvaTec/MelvaTec.asmx"
+    Public Shared ReadOnly AppVersionURL As String = If(System.Configuration.ConfigurationManager.AppSettings("AppVersionURL"), "http://www.versions.example/CoApplicationVersion/ApplicationVersion.asmx")
+    Public Shared ReadOnly MelvaTecURL As String = If(System.Configuration.ConfigurationManager.AppSettings("MelvaTecURL"), "https://live.service.example/AsMelvaTec/MelvaTec.asmx")
 
     ''' <summary>
     ''' Milliseconds between update checks: 1000 * 60 * 60 * 6 = 21,600,000, which is six hours and

@@ -167,7 +167,7 @@ Public Class DownloadQueueControl
             SaveProductFile(ddfData.Artwork)
         End If
         Dim Service As New DesktopDownloader.MelvaTec.WS.MelvaTec
-        Service.Url = "https://live.service.example/WebService/MelvaTec.asmx"
+        Service.Url = Constants.MelvaTecURL
         Service.Proxy = [Global].Proxy(Nothing)
         Service.Credentials = [Global].Credentials(Nothing)
         ' The service is told only after the optional .xml and .txt files have been written.
@@ -339,7 +339,7 @@ Public Class DownloadQueueControl
         Dim iRowCount As Integer = -1
         Dim Service As New DesktopDownloader.MelvaTec.WS.MelvaTec
         Dim strBuilder As String = ""
-        Service.Url = "https://live.service.example/WebService/MelvaTec.asmx"
+        Service.Url = Constants.MelvaTecURL
         Service.Proxy = [Global].Proxy(Nothing)
         Service.Credentials = [Global].Credentials(Nothing)
         Dim adAD As ArtworkDetail() = (Service.ArtworkDetails([Global].Settings.Configuration.Username, [Global].Settings.Configuration.Password, afFile.ArtworkId, iRowCount))

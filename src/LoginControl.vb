@@ -28,7 +28,7 @@ Public Class LoginControl
     Private Sub btnVerify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnVerify.Click
         Dim melvaTec As New DesktopDownloader.MelvaTec.WS.MelvaTec
         Dim intId As Integer = -1
-        melvaTec.Url = "https://live.publisher-service.example/PublisherService/PublisherService.asmx"
+        melvaTec.Url = Constants.MelvaTecURL
         Try
             ' Without an argument the saved configuration is used. Calling it also sets the
             ' process-wide default proxy.
@@ -78,7 +78,7 @@ Public Class LoginControl
         If blVerified = False Then
             Dim intId As Integer = -1
             Dim melvatec As New DesktopDownloader.MelvaTec.WS.MelvaTec
-            melvatec.Url = "https://live.publisher-service.example/PublisherService/PublisherService.asmx"
+            melvatec.Url = Constants.MelvaTecURL
             melvatec.Proxy = [Global].Proxy(sfSettings)
             melvatec.Credentials = [Global].Credentials(sfSettings)
             Try

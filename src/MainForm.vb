@@ -23,7 +23,7 @@ Partial Public Class MainForm
         Dim bValid As Boolean = True
         Dim iVersion As Integer = -1
 
-        If Not Settings.Valid Then
+        If Not [Global].Settings.Valid Then
             sfSettings = New SettingsForm(Me, True)
             Dim dResult As DialogResult = sfSettings.ShowDialog()
             If dResult = DialogResult.Abort Then bValid = False
@@ -33,15 +33,15 @@ Partial Public Class MainForm
             Application.Exit()
         Else
             ' An empty size means no position was saved yet, so the designer layout is kept.
-            If Not Settings.Configuration.WinPosition.Size.IsEmpty Then
-                Me.Location = Settings.Configuration.WinPosition.Location
-                Me.Size = Settings.Configuration.WinPosition.Size
+            If Not [Global].Settings.Configuration.WinPosition.Size.IsEmpty Then
+                Me.Location = [Global].Settings.Configuration.WinPosition.Location
+                Me.Size = [Global].Settings.Configuration.WinPosition.Size
             End If
-            Me.Text = "Desktop Downloader V2.03 (" & Settings.Configuration.PublisherName & ")"
+            Me.Text = "Desktop Downloader V2.03 (" & [Global].Settings.Configuration.PublisherName & ")"
 
             Try
                 Dim objVersion As New Version.WS.ApplicationVersion()
-                objVersion.Url = "http://versions.example/ApplicationVersion/ApplicationVersion.asmx"
+                objVersion.Url = Constants.AppVersionURL
                 objVersion.Proxy = Proxy(Nothing)
                 objVersion.Credentials = Credentials(Nothing)
                 iVersion = objVersion.IsValidVersion("DesktopDownloader", 4)
@@ -156,7 +156,7 @@ Partial Public Class MainForm
         Dim iVersion As Integer
         Try
             Dim objVersion As New Version.WS.ApplicationVersion()
-            objVersion.Url = "http://versions.example/ApplicationVersion/ApplicationVersion.asmx"
+            objVersion.Url = Constants.AppVersionURL
             objVersion.Proxy = Proxy(Nothing)
             objVersion.Credentials = Credentials(Nothing)
             iVersion = objVersion.IsValidVersion("DesktopDownloader", 4)
@@ -176,9 +176,11 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub MainForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        ' Saved here and restored in Load at the next start.
-        Settings.Configuration.WinPosition = New Rectangle(Me.Location, Me.Size)
-        Settings.Save(Nothing)
+        ' Saved here and restored in Load at the next start. Nothing is written before the first
+        ' save, so closing the first-run window unsaved leaves no Config.xml.
+        If Not [Global].Settings.Valid Then Return
+        [Global].Settings.Configuration.WinPosition = New Rectangle(Me.Location, Me.Size)
+        [Global].Settings.Save(Nothing)
     End Sub
 
     Private Sub miCheckUpdates_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miCheckUpdates.Click

@@ -23,7 +23,7 @@ Public Class NewVersionsForm
 
         ' Create a new web service object
         Dim wsVersion As New Version.WS.ApplicationVersion()
-        wsVersion.Url = "http://updates.example/CoApplicationVersion/ApplicationVersion.asmx"
+        wsVersion.Url = Constants.AppVersionURL
         wsVersion.Proxy = [Global].Proxy(Nothing)
         wsVersion.Credentials = [Global].Credentials(Nothing)
 

@@ -65,10 +65,10 @@ Public Class PreviousDownloadControl
         Me.gbContainer.Enabled = False
         Dim iReturnValue As Integer = -1
         Dim adExtras As New MelvaTec.WS.MelvaTec
-        adExtras.Url = "https://live.service.example/AsMelvaTec/MelvaTec.asmx"
+        adExtras.Url = Constants.MelvaTecURL
         adExtras.Proxy = [Global].Proxy(Nothing)
         adExtras.Credentials = [Global].Credentials(Nothing)
-        adExtras.BeginPreviousArtwork(Settings.Configuration.Username, Settings.Configuration.Password, Me.iHourCount, iReturnValue, AddressOf RequestDone, adExtras)
+        adExtras.BeginPreviousArtwork([Global].Settings.Configuration.Username, [Global].Settings.Configuration.Password, Me.iHourCount, iReturnValue, AddressOf RequestDone, adExtras)
     End Sub
 
     Private Sub PreviousDownloadControl_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
@@ -80,7 +80,7 @@ Public Class PreviousDownloadControl
     Private Sub RequestDone(ByVal result As System.IAsyncResult)
         Dim iReturnValue As Integer = -1
         Dim adExtras As MelvaTec.WS.MelvaTec = CType(result.AsyncState, MelvaTec.WS.MelvaTec)
-        Dim adfArtwork() As MelvaTec.WS.MelvaTecFile = adExtras.EndAvailableArtwork(result, iReturnValue)
+        Dim adfArtwork() As MelvaTec.WS.MelvaTecFile = adExtras.EndPreviousArtwork(result, iReturnValue)
 
         For iPos As Integer = 0 To adfArtwork.Length - 1
             With adfArtwork(iPos)

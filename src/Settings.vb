@@ -43,6 +43,7 @@ Public Class Settings
         ser.Serialize(wr, settings)
         wr.Close()
         fSettings = settings
+        fValid = True
     End Sub
 
     Public ReadOnly Property Valid() As Boolean
