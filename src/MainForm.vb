@@ -151,6 +151,11 @@ Partial Public Class MainForm
     End Function
 
     Private Sub CheckVersion(ByVal state As Object)
+        ' The timer calls from a pool thread; the check and its window run on the form's thread.
+        If Me.InvokeRequired Then
+            Me.Invoke(New TimerCallback(AddressOf CheckVersion), state)
+            Return
+        End If
         ' Stops the one-shot timer while the web service call runs. Both paths below re-arm it.
         Me.tmrNewVersion.Change(-1, -1)
         Dim iVersion As Integer
@@ -165,7 +170,7 @@ Partial Public Class MainForm
             Me.tmrNewVersion.Change(6 * 60 * 60 * 1000, -1)
             Return
         End Try
-        Dim nvsNewVersion As NewVersionsForm = New NewVersionsForm(Me, iVersion < 0)
+        Dim nvsNewVersion As NewVersionsForm = New NewVersionsForm(Me, iVersion = 0)
         If iVersion = 0 Then
             nvsNewVersion.ShowDialog(Me)
 

@@ -68,7 +68,9 @@ Public Class NewVersionsForm
             ' The user is trying to close the form, so quit the application
             MessageBox.Show("Your current version of DesktopDownloader has expired. You must upgrade to a new version to continue using it")
             ' Closing is not cancelled. When an upgrade is required, any close, including Escape,
-            ' ends the application.
+            ' ends the application. Application.Exit closes this form again, so the flag is
+            ' cleared first and the message shows once.
+            blRequireUpgrade = False
             Application.Exit()
         End If
 

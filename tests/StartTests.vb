@@ -1,6 +1,7 @@
 Imports DesktopDownloader
 
 Public Class StartTests
+    Inherits WindowTest
 
     <Fact>
     Public Sub FirstRunSettingsKeepsAnInvalidProxyPortUnsavedAndClosingEndsTheProgram()
@@ -26,6 +27,135 @@ Public Class StartTests
         Assert.True(blStaysOnProxy)
         Assert.False(File.Exists("Config.xml"))
         Assert.True(mf.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub ValidVersionOpensTheMainWindowOnAvailableArtwork()
+        Dim mf As MainForm = OpenMain(1)
+        Assert.True(Pump(Function() mf.Visible))
+        Assert.Equal("Desktop Downloader V2.03 (Coastal Courier)", mf.Text)
+        Assert.True(mf.ucAvailableArtwork.Visible)
+        Assert.False(mf.ucDownloadQueue.Visible)
+        Assert.True(mf.tvViews.Nodes(2).IsExpanded)
+        Assert.Null(OpenForm(Of NewVersionsForm)())
+        mf.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NewerVersionIsOfferedBesideTheMainWindow()
+        Dim mf As MainForm = OpenMain(2)
+        Assert.True(Pump(Function() OpenForm(Of NewVersionsForm)() IsNot Nothing))
+        Assert.True(mf.Visible)
+        OpenForm(Of NewVersionsForm)().Close()
+        Assert.Null(OpenMessageBox())
+        Assert.False(mf.IsDisposed)
+        mf.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ExpiredVersionRequiresTheUpgradeAndClosingItEndsTheProgram()
+        Dim iListed As Integer = -1
+        Dim sMessage As String = Nothing
+        WhenReady(Function() OpenMessageBox() IsNot Nothing,
+                  Sub()
+                      sMessage = MessageText(OpenMessageBox())
+                      Answer(OpenMessageBox(), "OK")
+                  End Sub)
+        WhenReady(Function() OpenForm(Of NewVersionsForm)() IsNot Nothing,
+                  Sub()
+                      iListed = OpenForm(Of NewVersionsForm)().lvVersions.Items.Count
+                      OpenForm(Of NewVersionsForm)().Close()
+                  End Sub)
+        Dim mf As MainForm = Nothing
+        Record.Exception(Sub() mf = OpenMain(0))
+        Pump(Function() iListed >= 0)
+        Rethrow()
+        Assert.Equal(2, iListed)
+        Assert.StartsWith("Your current version of DesktopDownloader has expired", sMessage)
+        Assert.True(Pump(Function() Application.OpenForms.Count = 0))
+    End Sub
+
+    <Fact>
+    Public Sub UnverifiedVersionAsksForSettingsAndNoEndsTheProgram()
+        Dim sCaption As String = Nothing
+        WhenReady(Function() OpenMessageBox() IsNot Nothing,
+                  Sub()
+                      sCaption = OpenMessageBox().Text
+                      Answer(OpenMessageBox(), "No")
+                  End Sub)
+        Dim mf As MainForm = Nothing
+        Record.Exception(Sub() mf = OpenMain(-1))
+        Rethrow()
+        Assert.Equal(Constants.UnableToVerifyTitle, sCaption)
+        Assert.True(Pump(Function() Application.OpenForms.Count = 0))
+    End Sub
+
+    <Fact>
+    Public Sub UnverifiedVersionYesOpensTheFirstRunSettings()
+        Dim blSettingsShown As Boolean
+        WhenReady(Function() OpenMessageBox() IsNot Nothing,
+                  Sub()
+                      WhenReady(Function() OpenForm(Of SettingsForm)() IsNot Nothing,
+                                Sub()
+                                    blSettingsShown = Not OpenForm(Of SettingsForm)().btnCancel.Enabled
+                                    OpenForm(Of SettingsForm)().Close()
+                                End Sub)
+                      Answer(OpenMessageBox(), "Yes")
+                  End Sub)
+        Record.Exception(Sub() OpenMain(-1))
+        Rethrow()
+        Assert.True(blSettingsShown)
+        Assert.True(Pump(Function() Application.OpenForms.Count = 0))
+    End Sub
+
+    <Fact>
+    Public Sub TreeNodesShowTheirViewsAndTheParentNodeMovesToOneHour()
+        Dim mf As MainForm = OpenMain(1)
+        mf.tvViews.SelectedNode = mf.tvViews.Nodes(1)
+        Assert.True(mf.ucDownloadQueue.Visible)
+        Assert.False(mf.ucAvailableArtwork.Visible)
+        mf.tvViews.SelectedNode = mf.tvViews.Nodes(2)
+        Assert.Same(mf.tvViews.Nodes(2).Nodes(0), mf.tvViews.SelectedNode)
+        Assert.True(mf.ucPrevious1Hour.Visible)
+        mf.tvViews.SelectedNode = mf.tvViews.Nodes(2).Nodes(3)
+        Assert.True(mf.ucPrevious7Day.Visible)
+        Assert.False(mf.ucPrevious1Hour.Visible)
+        mf.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ClosingSavesTheWindowPlaceAndTheNextStartRestoresIt()
+        Dim mf As MainForm = OpenMain(1)
+        mf.Location = New Point(40, 30)
+        mf.Size = New Size(900, 600)
+        mf.miExit.PerformClick()
+        Assert.True(mf.IsDisposed)
+        [Global].Settings.Load()
+        Assert.Equal(New Rectangle(40, 30, 900, 600), [Global].Settings.Configuration.WinPosition)
+        Dim mfNext As New MainForm()
+        mfNext.Show()
+        Assert.Equal(New Size(900, 600), mfNext.Size)
+        Assert.Equal(New Point(40, 30), mfNext.Location)
+        mfNext.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PeriodicCheckEnforcesAnExpiredVersion()
+        Dim mf As MainForm = OpenMain(1)
+        Dim sMessage As String = Nothing
+        WhenReady(Function() OpenMessageBox() IsNot Nothing,
+                  Sub()
+                      sMessage = MessageText(OpenMessageBox())
+                      Answer(OpenMessageBox(), "OK")
+                  End Sub)
+        WhenReady(Function() OpenForm(Of NewVersionsForm)() IsNot Nothing, Sub() OpenForm(Of NewVersionsForm)().Close())
+        ServiceStub.ServiceStub.VersionAnswer = 0
+        ' Fired now instead of in six hours.
+        Dim tmr As Threading.Timer = CType(GetType(MainForm).GetField("tmrNewVersion", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(mf), Threading.Timer)
+        tmr.Change(0, -1)
+        Assert.True(Pump(Function() mf.IsDisposed))
+        Rethrow()
+        Assert.StartsWith("Your current version of DesktopDownloader has expired", sMessage)
     End Sub
 
 End Class

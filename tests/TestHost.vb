@@ -1,6 +1,17 @@
 Imports System.Threading
 
 ''' <summary>
+''' Base of the test classes: xunit disposes it after each test.
+''' </summary>
+Public MustInherit Class WindowTest
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CleanUp()
+    End Sub
+End Class
+
+''' <summary>
 ''' Shared set-up for the tests: the service stub in this process on the port that App.config
 ''' names, a fresh working folder per test, and a message pump that waits for a condition.
 ''' </summary>
@@ -8,6 +19,7 @@ Public Module TestHost
 
     Private stub As ServiceStub.ServiceStub
     Private exInTimer As Exception
+    Private lstTimers As New List(Of System.Windows.Forms.Timer)
 
     ''' <summary>
     ''' Starts the stub once, gives the test an empty working folder and reloads the settings from
@@ -41,20 +53,50 @@ Public Module TestHost
     ''' </summary>
     Public Sub WhenReady(ByVal fnReady As Func(Of Boolean), ByVal action As Action)
         Dim tmr As New System.Windows.Forms.Timer()
+        Dim ctlPoster As New Control()
+        ctlPoster.CreateControl()
         tmr.Interval = 100
+        lstTimers.Add(tmr)
         AddHandler tmr.Tick, Sub()
                                  If Not fnReady() Then Return
                                  tmr.Stop()
-                                 Try
-                                     action()
-                                 Catch ex As Exception
-                                     exInTimer = ex
-                                     For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                         frm.Close()
-                                     Next
-                                 End Try
+                                 ' Posted, so that a window the action opens runs its loop outside this tick.
+                                 ctlPoster.BeginInvoke(New Action(
+                                     Sub()
+                                         Try
+                                             action()
+                                         Catch ex As Exception
+                                             exInTimer = ex
+                                             For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                                 frm.Close()
+                                             Next
+                                         End Try
+                                     End Sub))
                              End Sub
         tmr.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Ends what a test leaves behind: waiting actions and open windows.
+    ''' </summary>
+    Public Sub CleanUp()
+        For Each tmr As System.Windows.Forms.Timer In lstTimers
+            tmr.Dispose()
+        Next
+        lstTimers.Clear()
+        For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            frm.Dispose()
+        Next
+        exInTimer = Nothing
+        ' Application.Exit leaves a quit request that would end the next test's first window loop
+        ' at once; a short loop of its own takes it.
+        Dim frmDrain As New Form()
+        Dim tmrClose As New System.Windows.Forms.Timer() With {.Interval = 50}
+        AddHandler tmrClose.Tick, Sub() frmDrain.Close()
+        tmrClose.Start()
+        frmDrain.ShowDialog()
+        tmrClose.Dispose()
+        frmDrain.Dispose()
     End Sub
 
     Public Sub Rethrow()
@@ -62,5 +104,50 @@ Public Module TestHost
         exInTimer = Nothing
         If ex IsNot Nothing Then Throw New Exception("Failed inside a window's loop", ex)
     End Sub
+
+    ''' <summary>
+    ''' Opens the main window, as the program does at start, with a Config.xml for the stub's
+    ''' account pub1 and the working folder as download folder, and with iAnswer as the version
+    ''' service's answer. fnEdit may change the settings first.
+    ''' </summary>
+    Public Function OpenMain(ByVal iAnswer As Integer, Optional ByVal fnEdit As Action(Of DesktopDownloader.SettingsFile) = Nothing) As DesktopDownloader.MainForm
+        Dim sf As New DesktopDownloader.SettingsFile()
+        sf.Username = "pub1"
+        sf.Password = "secret1"
+        sf.PublisherName = "Coastal Courier"
+        sf.LocalPath = FreshFolder()
+        If fnEdit IsNot Nothing Then fnEdit(sf)
+        DesktopDownloader.Global.Settings.Save(sf)
+        ServiceStub.ServiceStub.VersionAnswer = iAnswer
+        Dim mf As New DesktopDownloader.MainForm()
+        mf.Show()
+        Application.DoEvents()
+        Return mf
+    End Function
+
+    ''' <summary>
+    ''' The open window of type T, or Nothing.
+    ''' </summary>
+    Public Function OpenForm(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(frm) frm.Visible)
+    End Function
+
+    ''' <summary>
+    ''' The open message box, or Nothing; Mono shows it as a form of its own.
+    ''' </summary>
+    Public Function OpenMessageBox() As Form
+        Return Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(frm) frm.Visible AndAlso frm.GetType().Name.Contains("MessageBox"))
+    End Function
+
+    ''' <summary>
+    ''' Presses the message box's button that reads sButton ("Yes", "No", "OK").
+    ''' </summary>
+    Public Sub Answer(ByVal frmBox As Form, ByVal sButton As String)
+        frmBox.Controls.OfType(Of Button)().First(Function(btn) btn.Text = sButton).PerformClick()
+    End Sub
+
+    Public Function MessageText(ByVal frmBox As Form) As String
+        Return CStr(frmBox.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frmBox))
+    End Function
 
 End Module
