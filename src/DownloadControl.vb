@@ -76,7 +76,8 @@ Public Class DownloadControl
         ' Only an empty path is rejected. Whitespace or a folder that does not exist still passes.
         Me.lblInvalid.Visible = (Me.txtLocalPath.Text.Length <= 0)
 
-        Return Not Me.lblInvalid.Visible
+        ' Read from the text: the label reads as hidden while this page is not shown.
+        Return Me.txtLocalPath.Text.Length > 0
 
     End Function
 
