@@ -150,4 +150,19 @@ Public Module TestHost
         Return CStr(frmBox.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frmBox))
     End Function
 
+    ''' <summary>
+    ''' Calls a window's own event handler by name, for events that only the mouse or the
+    ''' keyboard raise.
+    ''' </summary>
+    Public Sub Raise(ByVal oTarget As Object, ByVal sHandler As String, ByVal e As EventArgs)
+        oTarget.GetType().GetMethod(sHandler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oTarget, New Object() {oTarget, e})
+    End Sub
+
+    ''' <summary>
+    ''' The texts of one column of a list, top to bottom.
+    ''' </summary>
+    Public Function Column(ByVal lv As ListView, ByVal iColumn As Integer) As String()
+        Return lv.Items.Cast(Of ListViewItem)().Select(Function(lvi) lvi.SubItems(iColumn).Text).ToArray()
+    End Function
+
 End Module
