@@ -44,7 +44,7 @@ Public Class SettingsForm
     End Sub
 
     Private Sub lbSettings_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbSettings.SelectedIndexChanged
-        ' Selecting the page already shown, as btnSave_Click does for a failed page, leaves no page.
+        ' Reselecting the page already shown, as btnSave_Click does for a failed page, stores nothing.
         If scCurrentView Is scSettings(lbSettings.SelectedIndex) Then Exit Sub
         scCurrentView.Visible = False
         ' Store the page being left into sfTempSettings first, so validation in btnSave_Click

@@ -55,12 +55,7 @@ Public Class StartTests
     <Fact>
     Public Sub ExpiredVersionRequiresTheUpgradeAndClosingItEndsTheProgram()
         Dim iListed As Integer = -1
-        Dim sMessage As String = Nothing
-        WhenReady(Function() OpenMessageBox() IsNot Nothing,
-                  Sub()
-                      sMessage = MessageText(OpenMessageBox())
-                      Answer(OpenMessageBox(), "OK")
-                  End Sub)
+        Dim asMessage As String() = WhenMessageBox("OK")
         WhenReady(Function() OpenForm(Of NewVersionsForm)() IsNot Nothing,
                   Sub()
                       iListed = OpenForm(Of NewVersionsForm)().lvVersions.Items.Count
@@ -71,22 +66,17 @@ Public Class StartTests
         Pump(Function() iListed >= 0)
         Rethrow()
         Assert.Equal(2, iListed)
-        Assert.StartsWith("Your current version of DesktopDownloader has expired", sMessage)
+        Assert.StartsWith("Your current version of DesktopDownloader has expired", asMessage(0))
         Assert.True(Pump(Function() Application.OpenForms.Count = 0))
     End Sub
 
     <Fact>
     Public Sub UnverifiedVersionAsksForSettingsAndNoEndsTheProgram()
-        Dim sCaption As String = Nothing
-        WhenReady(Function() OpenMessageBox() IsNot Nothing,
-                  Sub()
-                      sCaption = OpenMessageBox().Text
-                      Answer(OpenMessageBox(), "No")
-                  End Sub)
+        Dim asMessage As String() = WhenMessageBox("No")
         Dim mf As MainForm = Nothing
         Record.Exception(Sub() mf = OpenMain(-1))
         Rethrow()
-        Assert.Equal(Constants.UnableToVerifyTitle, sCaption)
+        Assert.Equal(Constants.UnableToVerifyText, asMessage(0))
         Assert.True(Pump(Function() Application.OpenForms.Count = 0))
     End Sub
 
@@ -142,12 +132,7 @@ Public Class StartTests
     <Fact>
     Public Sub PeriodicCheckEnforcesAnExpiredVersion()
         Dim mf As MainForm = OpenMain(1)
-        Dim sMessage As String = Nothing
-        WhenReady(Function() OpenMessageBox() IsNot Nothing,
-                  Sub()
-                      sMessage = MessageText(OpenMessageBox())
-                      Answer(OpenMessageBox(), "OK")
-                  End Sub)
+        Dim asMessage As String() = WhenMessageBox("OK")
         WhenReady(Function() OpenForm(Of NewVersionsForm)() IsNot Nothing, Sub() OpenForm(Of NewVersionsForm)().Close())
         ServiceStub.ServiceStub.VersionAnswer = 0
         ' Fired now instead of in six hours.
@@ -155,7 +140,7 @@ Public Class StartTests
         tmr.Change(0, -1)
         Assert.True(Pump(Function() mf.IsDisposed))
         Rethrow()
-        Assert.StartsWith("Your current version of DesktopDownloader has expired", sMessage)
+        Assert.StartsWith("Your current version of DesktopDownloader has expired", asMessage(0))
     End Sub
 
 End Class

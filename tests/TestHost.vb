@@ -146,6 +146,19 @@ Public Module TestHost
         frmBox.Controls.OfType(Of Button)().First(Function(btn) btn.Text = sButton).PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' Answers the next message box with sButton; the returned array receives its text.
+    ''' </summary>
+    Public Function WhenMessageBox(ByVal sButton As String) As String()
+        Dim asText(0) As String
+        WhenReady(Function() OpenMessageBox() IsNot Nothing,
+                  Sub()
+                      asText(0) = MessageText(OpenMessageBox())
+                      Answer(OpenMessageBox(), sButton)
+                  End Sub)
+        Return asText
+    End Function
+
     Public Function MessageText(ByVal frmBox As Form) As String
         Return CStr(frmBox.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frmBox))
     End Function
