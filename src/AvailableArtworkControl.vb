@@ -66,9 +66,12 @@ Public Class AvailableArtworkControl
     Private Sub lvArtwork_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvArtwork.SelectedIndexChanged
         btnDownload.Enabled = (lvArtwork.SelectedItems.Count > 0)
         btnDetails.Enabled = btnDownload.Enabled
-        ' A change of selection cancels any edit in progress.
-        lviSelected = Nothing
-        txtEdit.Visible = False
+        ' A change of selection to another row cancels any edit in progress. Mono raises the
+        ' change after MouseDown, passing through no selection, so neither cancels the clicked row.
+        If lvArtwork.SelectedItems.Count > 0 AndAlso Not lvArtwork.SelectedItems.Contains(lviSelected) Then
+            lviSelected = Nothing
+            txtEdit.Visible = False
+        End If
     End Sub
 
     Private Sub btnDownload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDownload.Click

@@ -135,7 +135,9 @@ Public Class DownloadNewVersionForm
 
         If blRequired Then
             If blComplete Or blContinue = False Then
-                Application.Exit()
+                ' The required-upgrade window that opened this one ends the application once this
+                ' window's own loop is over; an Exit from here would end only that loop under Mono.
+                DialogResult = DialogResult.Abort
             End If
         End If
 
@@ -150,7 +152,10 @@ Public Class DownloadNewVersionForm
     Private Sub btnRetry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRetry.Click
         Call SetupForm()
 
-        strmFile.SetLength(0)
+        ' An error or a finished download has closed the file and a cancelled one has not: either
+        ' way it is closed and created empty again.
+        strmFile.Close()
+        strmFile = New FileStream(sTargetFile, FileMode.Create)
         With DownloadQueue.Instance
             Call .Download(avVersion.URL, Me, Nothing, _
             New DownloadQueue.DownloadStarted(AddressOf Me.DownloadStarted), _

@@ -81,7 +81,9 @@ Public Class NewVersionsForm
         ' The button is enabled only while a row is selected, so SelectedItems(0) exists here.
         Dim oVersion As Version.WS.Version = aVersions(lvVersions.SelectedItems(0).Index)
         frmDownload = New DownloadNewVersionForm(mfParent, oVersion, blRequireUpgrade)
-        frmDownload.ShowDialog(Me)
+        ' Cancel in the download of a required upgrade answers Abort: closing here ends the
+        ' application.
+        If frmDownload.ShowDialog(Me) = DialogResult.Abort Then Me.Close()
 
     End Sub
 

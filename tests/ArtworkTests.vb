@@ -126,16 +126,27 @@ Public Class ArtworkTests
     Public Sub RenamingTheLocalFilenameTellsTheServiceAndLaterDownloadsUseIt()
         Dim mf As MainForm = OpenMain(1)
         Dim uc As AvailableArtworkControl = mf.ucAvailableArtwork
-        Search(mf, "A1001", blCollected:=True)
+        Search(mf, "A1001", blCollected:=True, blSameSource:=True)
         Dim rcCell As Rectangle = uc.lvArtwork.Items(0).GetBounds(ItemBoundsPortion.Entire)
         Dim iLocalFileX As Integer = Enumerable.Range(0, 4).Sum(Function(i) uc.lvArtwork.Columns(i).Width) + 5
         Dim meCell As New MouseEventArgs(MouseButtons.Left, 1, iLocalFileX, rcCell.Top + 2, 0)
-        Raise(uc, "lvArtwork_MouseDown", meCell)
+        ' A click in A1001's cell in Mono's order: MouseDown, then the selection changes.
+        Dim fnClick As Action = Sub()
+                                    Raise(uc, "lvArtwork_MouseDown", meCell)
+                                    uc.lvArtwork.SelectedItems.Clear()
+                                    uc.lvArtwork.Items(0).Selected = True
+                                End Sub
+        fnClick()
         Assert.True(uc.txtEdit.Visible)
         uc.txtEdit.Text = "never sent"
         Raise(uc, "txtEdit_KeyPress", New KeyPressEventArgs(ChrW(27)))
         Assert.False(uc.txtEdit.Visible)
-        Raise(uc, "lvArtwork_MouseDown", meCell)
+        ' Another row cancels the edit.
+        fnClick()
+        uc.lvArtwork.Items(0).Selected = False
+        uc.lvArtwork.Items(1).Selected = True
+        Assert.False(uc.txtEdit.Visible)
+        fnClick()
         uc.txtEdit.Text = "harbour/A1001 final"
         Raise(uc, "txtEdit_KeyPress", New KeyPressEventArgs(ChrW(13)))
         Assert.True(Pump(Function() uc.lvArtwork.Items(0).SubItems(4).Text = "harbour/A1001 final"))
@@ -211,11 +222,15 @@ Public Class ArtworkTests
         frm.lvVersions.Items(1).Selected = True
         Assert.Equal("Works behind more proxies.", frm.lblReleaseNotes.Text)
         Dim asShown As String() = Nothing
-        WhenReady(Function() OpenForm(Of DownloadNewVersionForm)() IsNot Nothing AndAlso OpenForm(Of DownloadNewVersionForm)().lblStatus.Text <> "Downloading",
+        ' Mono refuses the hand-off of the finished file, so the download ends in an error and
+        ' offers Retry, which downloads it again.
+        WhenReady(Function() OpenForm(Of DownloadNewVersionForm)() IsNot Nothing AndAlso OpenForm(Of DownloadNewVersionForm)().btnRetry.Visible,
                   Sub()
                       Dim frmDownload As DownloadNewVersionForm = OpenForm(Of DownloadNewVersionForm)()
                       asShown = New String() {frmDownload.gbContainer.Text, frmDownload.lblFileSize.Text}
-                      frmDownload.Close()
+                      File.Delete("DesktopDownloaderSetup220.msi")
+                      frmDownload.btnRetry.PerformClick()
+                      WhenReady(Function() frmDownload.btnRetry.Visible, AddressOf frmDownload.Close)
                   End Sub)
         frm.btnDownload.PerformClick()
         Rethrow()

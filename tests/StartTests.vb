@@ -52,22 +52,36 @@ Public Class StartTests
         mf.Close()
     End Sub
 
-    <Fact>
-    Public Sub ExpiredVersionRequiresTheUpgradeAndClosingItEndsTheProgram()
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub ExpiredVersionRequiresTheUpgradeAndClosingItEndsTheProgram(ByVal blCancelDownload As Boolean)
         Dim iListed As Integer = -1
+        Dim frmMain As Form = Nothing
         Dim asMessage As String() = WhenMessageBox("OK")
         WhenReady(Function() OpenForm(Of NewVersionsForm)() IsNot Nothing,
                   Sub()
-                      iListed = OpenForm(Of NewVersionsForm)().lvVersions.Items.Count
-                      OpenForm(Of NewVersionsForm)().Close()
+                      Dim frm As NewVersionsForm = OpenForm(Of NewVersionsForm)()
+                      iListed = frm.lvVersions.Items.Count
+                      frmMain = frm.Owner
+                      If Not blCancelDownload Then
+                          frm.Close()
+                          Return
+                      End If
+                      ' Cancel once the download has ended, here in the hand-off error.
+                      WhenReady(Function() OpenForm(Of DownloadNewVersionForm)() IsNot Nothing AndAlso OpenForm(Of DownloadNewVersionForm)().btnRetry.Visible,
+                                Sub() OpenForm(Of DownloadNewVersionForm)().btnClose.PerformClick())
+                      frm.btnDownload.PerformClick()
                   End Sub)
-        Dim mf As MainForm = Nothing
-        Record.Exception(Sub() mf = OpenMain(0))
+        Record.Exception(Sub() OpenMain(0))
         Pump(Function() iListed >= 0)
         Rethrow()
         Assert.Equal(2, iListed)
         Assert.StartsWith("Your current version of DesktopDownloader has expired", asMessage(0))
+        ' A second message would stay open.
         Assert.True(Pump(Function() Application.OpenForms.Count = 0))
+        Assert.True(frmMain.IsDisposed)
+        Assert.Empty(Directory.GetFiles(".", "*.pdf"))
     End Sub
 
     <Fact>
