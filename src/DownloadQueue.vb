@@ -125,7 +125,7 @@ Public Class DownloadQueue
 
             qi = CType(result.AsyncState, QueueInfo)
 
-            While Not qi.Result.IsCompleted
+            While Not result.IsCompleted
                 Thread.Sleep(500)
             End While
 
