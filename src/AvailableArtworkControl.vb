@@ -229,6 +229,11 @@ Public Class AvailableArtworkControl
     End Sub
 
     Private Sub RequestDone(ByVal result As System.IAsyncResult)
+        ' The answer comes on a pool thread; the list is filled on the control's own thread.
+        If Me.InvokeRequired Then
+            Me.Invoke(New AsyncCallback(AddressOf RequestDone), result)
+            Return
+        End If
         Dim iMaxResults As Integer = -1
         Dim ws As MelvaTec.WS.MelvaTec = DirectCast(result.AsyncState, MelvaTec.WS.MelvaTec)
         Dim files() As MelvaTecFile = ws.EndAvailableArtwork(result, iMaxResults)

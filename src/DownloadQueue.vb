@@ -148,7 +148,7 @@ Public Class DownloadQueue
                 'they stopped us before we started
                 strmResponse.Close()
                 wresp.Close()
-                qi.Cleanup(qi.Data, True)
+                qi.Sync.Invoke(qi.Cleanup, New Object() {qi.Data, True})
                 Exit Sub
             End If
 
