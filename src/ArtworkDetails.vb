@@ -39,10 +39,21 @@ Public Class ArtworkDetails
     End Sub
 
     Private Sub HandleDetails(ByVal state As System.IAsyncResult)
+        ' The answer comes on a pool thread; the list is filled on the window's own thread, and
+        ' dropped once the window is closed.
+        If Me.InvokeRequired Then
+            If Not Me.IsDisposed Then Me.Invoke(New AsyncCallback(AddressOf HandleDetails), state)
+            Return
+        End If
         'Unpacking artwork information
         Dim iReturnFlags As Integer = -1
         Dim webArtwork As MelvaTec.WS.MelvaTec = CType(state.AsyncState, MelvaTec.WS.MelvaTec)
-        Dim artworkDetails As MelvaTec.WS.ArtworkDetail() = webArtwork.EndArtworkDetails(state, iReturnFlags)
+        Dim artworkDetails As MelvaTec.WS.ArtworkDetail() = {}
+        Try
+            artworkDetails = webArtwork.EndArtworkDetails(state, iReturnFlags)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
 
         'Adding information into listview
         For i As Integer = 0 To artworkDetails.Length - 1
@@ -109,6 +120,8 @@ Public Class ArtworkDetails
 
         'Hide progressbar
         Dim resized As New Bitmap(bPreview, pic.Y, pic.X)
+        bPreview.Dispose()
+        swImage.Dispose()
         ' The progress bar sits at the same spot as the preview box and would cover the image.
         Me.pbPreviewDownload.Visible = False
 

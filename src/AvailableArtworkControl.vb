@@ -199,6 +199,12 @@ Public Class AvailableArtworkControl
     End Sub
 
     Private Sub RefreshArtwork(Optional ByVal state As Object = Nothing)
+        ' The five-minute timer calls from a pool thread; the list is cleared on the control's own
+        ' thread.
+        If Me.InvokeRequired Then
+            Me.Invoke(New TimerCallback(AddressOf RefreshArtwork), state)
+            Return
+        End If
         ' Stop the timer first so no tick starts a second request while this one is outstanding;
         ' RequestDone re-arms it.
         tmrRefreshArtwork.Change(System.Threading.Timeout.Infinite, System.Threading.Timeout.Infinite)
@@ -229,14 +235,21 @@ Public Class AvailableArtworkControl
     End Sub
 
     Private Sub RequestDone(ByVal result As System.IAsyncResult)
-        ' The answer comes on a pool thread; the list is filled on the control's own thread.
+        ' The answer comes on a pool thread; the list is filled on the control's own thread, and
+        ' dropped once the window is closed.
         If Me.InvokeRequired Then
-            Me.Invoke(New AsyncCallback(AddressOf RequestDone), result)
+            If Not Me.IsDisposed Then Me.Invoke(New AsyncCallback(AddressOf RequestDone), result)
             Return
         End If
         Dim iMaxResults As Integer = -1
         Dim ws As MelvaTec.WS.MelvaTec = DirectCast(result.AsyncState, MelvaTec.WS.MelvaTec)
-        Dim files() As MelvaTecFile = ws.EndAvailableArtwork(result, iMaxResults)
+        ' A failed request lists nothing and leaves the search usable again.
+        Dim files() As MelvaTecFile = {}
+        Try
+            files = ws.EndAvailableArtwork(result, iMaxResults)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
         Dim ucDL As DownloadQueueControl = DirectCast(Parent, MainForm).ucDownloadQueue
         ' walk through the files in the collection
 
@@ -288,10 +301,21 @@ Public Class AvailableArtworkControl
     End Sub
 
     Private Sub NameOverridden(ByVal result As System.IAsyncResult)
+        ' The answer comes on a pool thread; the row is changed on the control's own thread, and
+        ' the answer dropped once the window is closed.
+        If Me.InvokeRequired Then
+            If Not Me.IsDisposed Then Me.Invoke(New AsyncCallback(AddressOf NameOverridden), result)
+            Return
+        End If
         Dim nod As NameOverrideData = DirectCast(result.AsyncState, NameOverrideData)
-        Dim iResult As Integer = nod.Request.EndSetArtworkFilenameOverride(result)
-        ' Only a result of 0 applies the new name; any other value leaves the row and the file
-        ' unchanged.
+        Dim iResult As Integer = -1
+        Try
+            iResult = nod.Request.EndSetArtworkFilenameOverride(result)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+        ' Only a result of 0 applies the new name; any other value, or a failed call, leaves the
+        ' row and the file unchanged.
         If iResult = 0 Then
             nod.Item.SubItems(kColLocalFile).Text = nod.NewName
             nod.Artwork.LocalFileName = nod.NewName

@@ -19,6 +19,8 @@ Public Class DownloadNewVersionForm
     Private dtStart As Date
     Private blContinue As Boolean
     Private blComplete As Boolean
+    ' True from the start of a transfer until DownloadCleanup, while it may still call back.
+    Private blRunning As Boolean
     Private strmFile As FileStream
     Private sTargetFile As String
     Private dtLastUpdated As Date
@@ -27,6 +29,7 @@ Public Class DownloadNewVersionForm
         Call SetupForm()
         sTargetFile = [Global].Settings.Configuration.LocalPath + "\" + avVersion.LocalFilename
         strmFile = New FileStream(sTargetFile, FileMode.Create)
+        blRunning = True
         With DownloadQueue.Instance
             Call .Download(avVersion.URL, Me, Nothing, _
             New DownloadQueue.DownloadStarted(AddressOf Me.DownloadStarted), _
@@ -74,7 +77,8 @@ Public Class DownloadNewVersionForm
             Dim dblSpeed As Double = CDbl(iBytesSoFar) / tspRemaining.TotalSeconds / CDbl(1024)
 
             lblSpeed.Text = String.Format("{0:#.00} Kbyte/s", dblSpeed)
-            pbPercent.Value = CInt(iBytesSoFar / iTotalLength * 100)
+            ' A total of -1 means the server sent no length, so there is no percentage to show.
+            If iTotalLength > -1 Then pbPercent.Value = CInt(iBytesSoFar / iTotalLength * 100)
 
             Dim iRemaining As Integer = CInt((iTotalLength - iBytesSoFar) / 1024)
             Dim iSeconds As Integer = CInt(iRemaining / dblSpeed)
@@ -125,7 +129,7 @@ Public Class DownloadNewVersionForm
     Private Sub DownloadCleanup( _
                 ByRef oData As Object, _
                 ByVal blUserCancelled As Boolean)
-
+        blRunning = False
 
     End Sub
 
@@ -150,12 +154,15 @@ Public Class DownloadNewVersionForm
     End Sub
 
     Private Sub btnRetry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRetry.Click
+        ' A cancelled transfer is started again only once it has stopped.
+        If blRunning Then Exit Sub
         Call SetupForm()
 
         ' An error or a finished download has closed the file and a cancelled one has not: either
         ' way it is closed and created empty again.
         strmFile.Close()
         strmFile = New FileStream(sTargetFile, FileMode.Create)
+        blRunning = True
         With DownloadQueue.Instance
             Call .Download(avVersion.URL, Me, Nothing, _
             New DownloadQueue.DownloadStarted(AddressOf Me.DownloadStarted), _

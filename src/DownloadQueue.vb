@@ -188,14 +188,16 @@ Public Class DownloadQueue
         Catch e As Exception
 
             If Not IsNothing(qi) Then
-                qi.Sync.Invoke(qi.Err, New Object() {qi.Data, e})
+                ' A window closed before its download ended has no handle and can no longer be
+                ' called.
+                If CType(qi.Sync, Control).IsHandleCreated Then qi.Sync.Invoke(qi.Err, New Object() {qi.Data, e})
                 If Not IsNothing(strmResponse) Then
                     strmResponse.Close()
                 End If
                 If Not IsNothing(wresp) Then
                     wresp.Close()
                 End If
-                qi.Sync.Invoke(qi.Cleanup, New Object() {qi.Data, False})
+                If CType(qi.Sync, Control).IsHandleCreated Then qi.Sync.Invoke(qi.Cleanup, New Object() {qi.Data, False})
             End If
 
         End Try

@@ -49,6 +49,8 @@ Public Class DownloadQueueControl
         Public File As FileStream = Nothing
         Public [Continue] As Boolean = True
         Public Failed As Boolean = False
+        ' True from queueing until DownloadCleanup, while a transfer may still call back.
+        Public Running As Boolean = True
         Public ToolTip As String
         Public Start As Date
         Public LastUpdated As Date
@@ -110,7 +112,7 @@ Public Class DownloadQueueControl
     Public Function Progress(ByRef oData As Object, ByVal iBytesSoFar As Integer, ByVal bData() As Byte, ByVal iDataLength As Integer, ByVal iTotalLength As Integer) As Boolean
         Dim ddfData As DownloadData = CType(oData, DownloadData)
         CType(oData, DownloadData).File.Write(bData, 0, iDataLength)
-        If Date.Now.Subtract(ddfData.LastUpdated).Milliseconds > 500 Then
+        If Date.Now.Subtract(ddfData.LastUpdated).TotalMilliseconds > 500 Then
             If iTotalLength = -1 Then
                 ' A total of -1 means the length is unknown, so this column shows kilobytes
                 ' received instead, e.g. 204800 bytes gives "200.00".
@@ -185,6 +187,7 @@ Public Class DownloadQueueControl
             ddfData.File.Close()
         End If
         ddfData.File = Nothing
+        ddfData.Running = False
         If (blUserCancelled) Then
             ddfData.Item.SubItems(kColStatus).Text = "Cancelled"
             ddfData.ToolTip = ""
@@ -194,8 +197,8 @@ Public Class DownloadQueueControl
     End Sub
 
     ''' <summary>
-    ''' One row per ArtworkId: a failed or cancelled row is reused and queued again, while a queued,
-    ''' running or finished one is left alone.
+    ''' One row per ArtworkId: a failed or cancelled row is reused and queued again once its transfer
+    ''' has stopped, while a queued, running or finished one is left alone.
     ''' </summary>
     Public Sub AddItem(ByRef artwork As MelvaTecFile)
         Dim frmMainForm As MainForm = CType(Me.Parent, MainForm)
@@ -205,7 +208,9 @@ Public Class DownloadQueueControl
         For Each de In htListItemDownloadData
             Dim ddfData As DownloadData = CType(de.Value, DownloadData)
             If ddfData.Artwork.ArtworkId = artwork.ArtworkId Then
-                If ddfData.Failed = True OrElse ddfData.Continue = False Then
+                ' A cancelled transfer is restarted only once it has stopped.
+                If (ddfData.Failed = True OrElse ddfData.Continue = False) AndAlso Not ddfData.Running Then
+                    ddfData.Running = True
                     ddfData.Continue = True
                     ddfData.Failed = False
                     ' Start opens a fresh stream, so the old closed one must not be reused.
@@ -249,9 +254,10 @@ Public Class DownloadQueueControl
         Dim ddfData As DownloadData
         For intItems As Integer = 0 To lvlcItems.Count - 1
             lviItem = lvlcItems.Item(intItems)
-            lviItem.SubItems(kColStatus).Text = "Cancelled"
             If htListItemDownloadData.Contains(lviItem) Then
                 ddfData = CType(htListItemDownloadData.Item(lviItem), DownloadData)
+                ' A failed row keeps its error.
+                If Not ddfData.Failed Then lviItem.SubItems(kColStatus).Text = "Cancelled"
                 ddfData.Continue = False
             End If
         Next
@@ -303,7 +309,7 @@ Public Class DownloadQueueControl
         fXML.WriteLine("<?xml version=""1.0"" standalone=""yes"" ?>")
         fXML.WriteLine("<Ad-Upload-Info>")
         fXML.WriteLine("<Advertiser-Info>")
-        fXML.WriteLine("<ImportFile>" & strPDFName & "</ImportFile>")
+        fXML.WriteLine("<ImportFile>" & System.Security.SecurityElement.Escape(strPDFName) & "</ImportFile>")
         fXML.WriteLine("<AdvertiserName></AdvertiserName>")
         fXML.WriteLine("<AgencyName></AgencyName>")
         fXML.WriteLine("<ContactName></ContactName>")
@@ -395,8 +401,8 @@ Public Class DownloadQueueControl
     End Sub
 
     ''' <summary>
-    ''' With a mixed selection, Retry (any failed or cancelled) and Cancel (any still active) can
-    ''' both be enabled.
+    ''' With a mixed selection, Retry (any failed or cancelled that has stopped) and Cancel (any still
+    ''' active) can both be enabled.
     ''' </summary>
     Private Sub SetButtonStates()
         Dim blRetry As Boolean = False
@@ -409,7 +415,7 @@ Public Class DownloadQueueControl
             lviItem = lvlcItems.Item(intItems)
             If htListItemDownloadData.Contains(lviItem) Then
                 ddfData = CType(htListItemDownloadData(lviItem), DownloadData)
-                If ddfData.Failed OrElse ddfData.Continue = False Then
+                If (ddfData.Failed OrElse ddfData.Continue = False) AndAlso Not ddfData.Running Then
                     blRetry = True
                 End If
                 If ddfData.Continue = True AndAlso ddfData.Failed = False Then

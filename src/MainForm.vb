@@ -55,6 +55,9 @@ Partial Public Class MainForm
                 If dResult = DialogResult.Yes Then
                     sfSettings = New SettingsForm(Me, True)
                     If sfSettings.ShowDialog() <> DialogResult.Abort Then
+                        ' The version is checked again with the new settings, and the views are set
+                        ' up once it passes.
+                        MainForm_Load(sender, e)
                     Else
                         Application.Exit()
                     End If

@@ -84,6 +84,7 @@ Public Class NewVersionsForm
         ' Cancel in the download of a required upgrade answers Abort: closing here ends the
         ' application.
         If frmDownload.ShowDialog(Me) = DialogResult.Abort Then Me.Close()
+        frmDownload.Dispose()
 
     End Sub
 

@@ -78,9 +78,21 @@ Public Class PreviousDownloadControl
     End Sub
 
     Private Sub RequestDone(ByVal result As System.IAsyncResult)
+        ' The answer comes on a pool thread; the list is filled on the control's own thread, and
+        ' dropped once the window is closed.
+        If Me.InvokeRequired Then
+            If Not Me.IsDisposed Then Me.Invoke(New AsyncCallback(AddressOf RequestDone), result)
+            Return
+        End If
         Dim iReturnValue As Integer = -1
         Dim adExtras As MelvaTec.WS.MelvaTec = CType(result.AsyncState, MelvaTec.WS.MelvaTec)
-        Dim adfArtwork() As MelvaTec.WS.MelvaTecFile = adExtras.EndPreviousArtwork(result, iReturnValue)
+        ' A failed request lists nothing and leaves Refresh usable again.
+        Dim adfArtwork() As MelvaTec.WS.MelvaTecFile = {}
+        Try
+            adfArtwork = adExtras.EndPreviousArtwork(result, iReturnValue)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
 
         For iPos As Integer = 0 To adfArtwork.Length - 1
             With adfArtwork(iPos)

@@ -67,8 +67,10 @@ Public Class ProxyControl
         cbEnableKeepAlive.Checked = False
     End Sub
     Public Overrides Function ValidSettings(ByRef sfSettings As SettingsFile) As Boolean
-        ' The port is checked only while the proxy is on. "8080" passes; "" and "abc" fail.
-        Dim validPort = ((Not cbProxy.Checked) OrElse (cbProxy.Checked AndAlso IsNumeric(txtPort.Text)))
+        ' The port is checked only while the proxy is on. "8080" passes; "", "abc" and a number
+        ' outside 0 to 65535 fail.
+        Dim validPort = ((Not cbProxy.Checked) OrElse (cbProxy.Checked AndAlso IsNumeric(txtPort.Text) _
+            AndAlso CDbl(txtPort.Text) >= IPEndPoint.MinPort AndAlso CDbl(txtPort.Text) <= IPEndPoint.MaxPort))
         If validPort Then
             Dim setf As New SettingsFile
             setf.UseProxy = cbProxy.Checked

@@ -21,10 +21,11 @@ Public Class Settings
     ''' </summary>
     Public Sub Load()
         Try
-            Dim sr As New StreamReader("Config.xml")
-            Dim dd As New XmlSerializer(GetType(SettingsFile))
-            fSettings = CType(dd.Deserialize(sr), SettingsFile)
-            sr.Close()
+            ' Using closes the file also when it cannot be read, so a later Save can write it.
+            Using sr As New StreamReader("Config.xml")
+                Dim dd As New XmlSerializer(GetType(SettingsFile))
+                fSettings = CType(dd.Deserialize(sr), SettingsFile)
+            End Using
             fValid = True
         Catch
             fValid = False

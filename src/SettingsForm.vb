@@ -37,7 +37,9 @@ Public Class SettingsForm
             End If
         Next
 
-        sfTempSettings = [Global].Settings.Configuration
+        ' An object of its own, so that the pages stored while editing reach the configuration only
+        ' through Save.
+        sfTempSettings = New SettingsFile
         scCurrentView = scSettings(0)
         scCurrentView.Visible = True
         btnCancel.Enabled = Not blRequireSave
@@ -71,6 +73,9 @@ Public Class SettingsForm
                 blValidSettings = False
                 Exit For
             End If
+            ' A page that passes is stored, so later pages check against what is on screen: the
+            ' login is looked up through the proxy page's values.
+            scSettings(i).SaveSettings(sfTempSettings)
         Next
 
         If blValidSettings Then

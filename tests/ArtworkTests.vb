@@ -47,6 +47,18 @@ Public Class ArtworkTests
         Dim asSameSource As String() = Search(mf, "A1001", blCollected:=True, blSameSource:=True)
         Assert.Contains("A0801", asSameSource)
         Assert.DoesNotContain("B1901", asSameSource)
+        With mf.ucAvailableArtwork
+            ' The five-minute refresh, fired now, searches again with the fields as they stand.
+            .txtArtworkId.Text = "B2001"
+            .txtPassword.Text = "open2001"
+            .cbSameSource.Checked = False
+            CType(GetType(AvailableArtworkControl).GetField("tmrRefreshArtwork", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(mf.ucAvailableArtwork), Threading.Timer).Change(0, -1)
+            Assert.True(Pump(Function() .lvArtwork.Enabled AndAlso Column(.lvArtwork, 1).SequenceEqual({"B2001"})))
+            ' A search that fails says so and leaves the search usable.
+            Assert.NotNull(FailureMessage(AddressOf .btnSearch.PerformClick))
+            Assert.True(Pump(Function() .lvArtwork.Enabled))
+            Assert.Empty(.lvArtwork.Items)
+        End With
     End Sub
 
     <Fact>
@@ -102,6 +114,25 @@ Public Class ArtworkTests
     End Sub
 
     <Fact>
+    Public Sub RetryAfterCancellingARunningDownloadWaitsUntilItHasStopped()
+        Dim mf As MainForm = OpenMain(1)
+        Dim lvQueue As ListView = mf.ucDownloadQueue.lvDownloadQueue
+        mf.tvViews.SelectedNode = mf.tvViews.Nodes(1)
+        mf.ucDownloadQueue.AddItem(New MelvaTec.WS.MelvaTecFile With {.Source = "Harbour Realty", .ArtworkId = "H1",
+                                   .ProductType = "Insert", .PageBlock = "3", .LocalFileName = "", .URL = HeldFile()})
+        Assert.True(Pump(Function() lvQueue.Items(0).SubItems(7).Text = "Downloading"))
+        lvQueue.Items(0).Selected = True
+        mf.ucDownloadQueue.btnCancel.PerformClick()
+        mf.ucDownloadQueue.btnRetry.PerformClick()
+        ReleaseHeldFile()
+        Assert.True(Pump(Function() mf.ucDownloadQueue.btnRetry.Enabled))
+        Assert.Equal("Cancelled", lvQueue.Items(0).SubItems(7).Text)
+        mf.ucDownloadQueue.btnRetry.PerformClick()
+        WaitForQueue(mf)
+        Assert.Equal(abHeld, File.ReadAllBytes("H1.pdf"))
+    End Sub
+
+    <Fact>
     Public Sub DetailsListTheRowsShowThePreviewAndQueueTheArtwork()
         Dim mf As MainForm = OpenMain(1)
         Search(mf, "B2001", "open2001", blCollected:=True)
@@ -146,6 +177,10 @@ Public Class ArtworkTests
         uc.lvArtwork.Items(0).Selected = False
         uc.lvArtwork.Items(1).Selected = True
         Assert.False(uc.txtEdit.Visible)
+        fnClick()
+        uc.txtEdit.Text = "not sent"
+        Assert.NotNull(FailureMessage(Sub() Raise(uc, "txtEdit_KeyPress", New KeyPressEventArgs(ChrW(13)))))
+        Assert.Equal("", uc.lvArtwork.Items(0).SubItems(4).Text)
         fnClick()
         uc.txtEdit.Text = "harbour/A1001 final"
         Raise(uc, "txtEdit_KeyPress", New KeyPressEventArgs(ChrW(13)))
@@ -201,6 +236,10 @@ Public Class ArtworkTests
 
         Dim uc1 As PreviousDownloadControl = mf.ucPrevious1Hour
         mf.tvViews.SelectedNode = mf.tvViews.Nodes(2).Nodes(0)
+        ' A refresh that fails says so and leaves Refresh usable.
+        Assert.NotNull(FailureMessage(AddressOf uc1.btnRefresh.PerformClick))
+        Assert.True(Pump(Function() uc1.btnRefresh.Enabled))
+        Assert.Empty(uc1.lvOldArtwork.Items)
         uc1.btnRefresh.PerformClick()
         Assert.False(uc1.btnRefresh.Enabled)
         Assert.True(Pump(Function() uc1.btnRefresh.Enabled))
@@ -236,6 +275,51 @@ Public Class ArtworkTests
         Rethrow()
         Assert.Equal(New String() {"Downloading: DesktopDownloader V2.20 (2026-12-10)", "16.00 Kbytes"}, asShown)
         Assert.Equal(File.ReadAllBytes(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "files", "DesktopDownloaderSetup220.msi")), File.ReadAllBytes("DesktopDownloaderSetup220.msi"))
+    End Sub
+
+    <Fact>
+    Public Sub UpdateWithoutALengthDownloadsAndCancelOrCloseMidwayStopsIt()
+        Dim mf As MainForm = OpenMain(1)
+        Dim fnWindow = Function(blNoLength As Boolean) New DownloadNewVersionForm(mf, New Version.WS.Version With {
+                           .Name = "DesktopDownloader V2.30", .URL = HeldFile(blNoLength), .LocalFilename = "held.msi"}, False)
+        Dim frm As DownloadNewVersionForm = fnWindow(True)
+        Dim sFileSize As String = Nothing
+        WhenReady(Function() frm.lblSpeed.Text <> "", Sub()
+                                                          sFileSize = frm.lblFileSize.Text
+                                                          ReleaseHeldFile()
+                                                      End Sub)
+        ' Mono refuses the hand-off of the finished file, which ends it in an error.
+        WhenReady(Function() sFileSize IsNot Nothing AndAlso frm.btnRetry.Visible, AddressOf frm.Close)
+        frm.ShowDialog(mf)
+        Rethrow()
+        Assert.Equal("Unknown", sFileSize)
+        Assert.Equal(abHeld, File.ReadAllBytes("held.msi"))
+        ' Retry at once after Cancel starts again only after the cancelled transfer has stopped.
+        frm = fnWindow(False)
+        Dim dtStopped As Date = Date.MaxValue
+        Dim sStatus As String = Nothing
+        WhenReady(Function() frm.lblSpeed.Text <> "", Sub()
+                                                          frm.btnClose.PerformClick()
+                                                          frm.btnRetry.PerformClick()
+                                                          ReleaseHeldFile()
+                                                          dtStopped = Now.AddSeconds(1)
+                                                      End Sub)
+        WhenReady(Function() Now > dtStopped, Sub()
+                                                  sStatus = frm.lblStatus.Text
+                                                  frm.btnRetry.PerformClick()
+                                                  WhenReady(Function() frm.btnRetry.Visible, AddressOf frm.Close)
+                                              End Sub)
+        frm.ShowDialog(mf)
+        Rethrow()
+        Assert.Contains(sStatus, {"Downloading", "Cancelled"})
+        Assert.Equal(abHeld, File.ReadAllBytes("held.msi"))
+        frm = fnWindow(False)
+        WhenReady(Function() frm.lblSpeed.Text <> "", AddressOf frm.Close)
+        frm.ShowDialog(mf)
+        Rethrow()
+        ReleaseHeldFile()
+        Pump(Function() False, 1)
+        Assert.Equal(kHeldPart, New FileInfo("held.msi").Length)
     End Sub
 
 End Class

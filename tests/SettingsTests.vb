@@ -33,6 +33,14 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub AnUnreadableConfigLoadsAsInvalidAndIsWrittenAgainOnSave()
+        FreshFolder("<SettingsFile><Username>pub1")
+        Assert.False([Global].Settings.Valid)
+        [Global].Settings.Save(New SettingsFile())
+        Assert.True(New Settings("Config.xml").Valid)
+    End Sub
+
+    <Fact>
     Public Sub VerifyTellsAStubAccountFromAWrongPassword()
         Dim sf As SettingsForm = OpenSettings(OpenMain(1))
         Assert.Equal("pub1", sf.ucLogin.txtPublisherId.Text)
@@ -48,15 +56,7 @@ Public Class SettingsTests
     Public Sub VerifyWithoutTheServiceSaysItCannotVerify()
         Dim sf As SettingsForm = OpenSettings(OpenMain(1))
         sf.lbSettings.SelectedIndex = 1
-        ' The service's address is pointed at a closed port for this call only.
-        Dim fiUrl As Reflection.FieldInfo = GetType(Constants).GetField("MelvaTecURL")
-        Dim sUrl As Object = fiUrl.GetValue(Nothing)
-        fiUrl.SetValue(Nothing, "http://127.0.0.1:9/AsMelvaTec/MelvaTec.asmx")
-        Try
-            sf.ucLogin.btnVerify.PerformClick()
-        Finally
-            fiUrl.SetValue(Nothing, sUrl)
-        End Try
+        WithoutService(AddressOf sf.ucLogin.btnVerify.PerformClick)
         Assert.Equal(" Unable to verify username / password", sf.ucLogin.lblVerify.Text)
     End Sub
 
@@ -90,6 +90,11 @@ Public Class SettingsTests
         sf.btnSave.PerformClick()
         Assert.Equal(2, sf.lbSettings.SelectedIndex)
         Assert.True(sf.ucDownload.lblInvalid.Visible)
+        ' A port beyond any port number fails the proxy page instead of throwing.
+        sf.ucProxy.cbProxy.Checked = True
+        sf.ucProxy.txtPort.Text = "99999999999"
+        sf.btnSave.PerformClick()
+        Assert.Equal(0, sf.lbSettings.SelectedIndex)
         Assert.True(sf.Visible)
         Assert.Equal(sBefore, File.ReadAllText("Config.xml"))
     End Sub
@@ -123,9 +128,13 @@ Public Class SettingsTests
         Assert.Equal("Publisher Name", sf.ucLogin.txtName.Text)
         Assert.Equal("", sf.ucLogin.txtPublisherId.Text)
         Assert.Equal(Application.StartupPath, sf.ucDownload.txtLocalPath.Text)
+        ' Pages left for another are stored for Save alone.
+        sf.lbSettings.SelectedIndex = 1
+        sf.lbSettings.SelectedIndex = 2
         sf.btnCancel.PerformClick()
         Assert.True(sf.IsDisposed)
         Assert.Null(mf.sfSettings)
+        Assert.Equal("pub1", [Global].Settings.Configuration.Username)
         sf = OpenSettings(mf)
         GetType(SettingsForm).GetMethod("SettingsForm_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(sf, New Object() {sf, New KeyEventArgs(Keys.Escape)})
         Assert.True(sf.IsDisposed)

@@ -113,6 +113,29 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub UnverifiedVersionYesAndSavedSettingsCheckAgainAndOpenTheViews()
+        WhenReady(Function() OpenMessageBox() IsNot Nothing,
+                  Sub()
+                      WhenReady(Function() OpenForm(Of SettingsForm)() IsNot Nothing,
+                                Sub()
+                                    Dim sf As SettingsForm = OpenForm(Of SettingsForm)()
+                                    sf.ucLogin.txtPublisherId.Text = "pub1"
+                                    sf.ucLogin.txtPassword.Text = "secret1"
+                                    ServiceStub.ServiceStub.VersionAnswer = 1
+                                    sf.btnSave.PerformClick()
+                                End Sub)
+                      Answer(OpenMessageBox(), "Yes")
+                  End Sub)
+        Dim mf As MainForm = OpenMain(-1)
+        Rethrow()
+        Assert.True(mf.ucAvailableArtwork.Visible)
+        mf.tvViews.SelectedNode = mf.tvViews.Nodes(1)
+        Assert.True(mf.ucDownloadQueue.Visible)
+        Assert.False(mf.ucAvailableArtwork.Visible)
+        mf.Close()
+    End Sub
+
+    <Fact>
     Public Sub TreeNodesShowTheirViewsAndTheParentNodeMovesToOneHour()
         Dim mf As MainForm = OpenMain(1)
         mf.tvViews.SelectedNode = mf.tvViews.Nodes(1)

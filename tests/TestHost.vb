@@ -27,6 +27,8 @@ Public Module TestHost
     ''' </summary>
     Public Function FreshFolder(Optional ByVal sConfig As String = Nothing) As String
         If stub Is Nothing Then stub = New ServiceStub.ServiceStub(8732, AppDomain.CurrentDomain.BaseDirectory)
+        ' As under a debugger on Windows: a control touched from another thread throws.
+        Control.CheckForIllegalCrossThreadCalls = True
         Dim sDir As String = Path.Combine(Path.GetTempPath(), "ddtest-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(sDir)
         Environment.CurrentDirectory = sDir
@@ -88,6 +90,7 @@ Public Module TestHost
             frm.Dispose()
         Next
         exInTimer = Nothing
+        mreHeld.Set()
         ' Application.Exit leaves a quit request that would end the next test's first window loop
         ' at once; a short loop of its own takes it.
         Dim frmDrain As New Form()
@@ -97,6 +100,84 @@ Public Module TestHost
         frmDrain.ShowDialog()
         tmrClose.Dispose()
         frmDrain.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Runs action with the artwork service's address pointed at a closed port.
+    ''' </summary>
+    Public Sub WithoutService(ByVal action As Action)
+        Dim fiUrl As Reflection.FieldInfo = GetType(DesktopDownloader.Constants).GetField("MelvaTecURL")
+        Dim oUrl As Object = fiUrl.GetValue(Nothing)
+        fiUrl.SetValue(Nothing, "http://127.0.0.1:9/AsMelvaTec/MelvaTec.asmx")
+        Try
+            action()
+        Finally
+            fiUrl.SetValue(Nothing, oUrl)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs action with the service unreachable and returns the text of the message box that the
+    ''' failed call shows, answered with OK, or Nothing when none comes.
+    ''' </summary>
+    Public Function FailureMessage(ByVal action As Action) As String
+        Dim asText As String() = WhenMessageBox("OK")
+        WithoutService(action)
+        Pump(Function() asText(0) IsNot Nothing)
+        Return asText(0)
+    End Function
+
+    ''' <summary>
+    ''' The bytes that HeldFile serves: the first kHeldPart at once, the rest after ReleaseHeldFile.
+    ''' </summary>
+    Public ReadOnly abHeld As Byte() = Enumerable.Range(0, 40000).Select(Function(i) CByte(i Mod 251)).ToArray()
+    Public Const kHeldPart As Integer = 4096
+    Private mreHeld As New ManualResetEvent(True)
+    Private hlHeld As Net.HttpListener
+
+    ''' <summary>
+    ''' The address of a file whose transfer stops after its first part until ReleaseHeldFile, so a
+    ''' test can act while it runs. blNoLength leaves out the length, as some servers do.
+    ''' </summary>
+    Public Function HeldFile(Optional ByVal blNoLength As Boolean = False) As String
+        mreHeld.Reset()
+        If hlHeld Is Nothing Then
+            hlHeld = New Net.HttpListener()
+            hlHeld.Prefixes.Add("http://127.0.0.1:8733/")
+            hlHeld.Start()
+            Dim thrAccept As New Thread(Sub()
+                                            While True
+                                                Dim ctx As Net.HttpListenerContext = hlHeld.GetContext()
+                                                ThreadPool.QueueUserWorkItem(AddressOf ServeHeld, ctx)
+                                            End While
+                                        End Sub)
+            thrAccept.IsBackground = True
+            thrAccept.Start()
+        End If
+        Return "http://127.0.0.1:8733/held" & If(blNoLength, "?nolength", "")
+    End Function
+
+    Public Sub ReleaseHeldFile()
+        mreHeld.Set()
+    End Sub
+
+    Private Sub ServeHeld(ByVal oContext As Object)
+        Dim ctx As Net.HttpListenerContext = CType(oContext, Net.HttpListenerContext)
+        If ctx.Request.Url.Query = "?nolength" Then
+            ctx.Response.SendChunked = True
+        Else
+            ctx.Response.ContentLength64 = abHeld.Length
+        End If
+        ' A transfer that the program stops closes the connection; the rest is then not sent.
+        Try
+            ctx.Response.OutputStream.Write(abHeld, 0, kHeldPart)
+            ctx.Response.OutputStream.Flush()
+            mreHeld.WaitOne()
+            ctx.Response.OutputStream.Write(abHeld, kHeldPart, abHeld.Length - kHeldPart)
+            ctx.Response.Close()
+        Catch ex As Exception
+            ctx.Response.Abort()
+        End Try
     End Sub
 
     Public Sub Rethrow()
