@@ -110,8 +110,6 @@ Public Class AvailableArtworkControl
 
     Private Sub btnDetails_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDetails.Click
         Dim lvic As ListView.SelectedListViewItemCollection = lvArtwork.SelectedItems
-        Dim ucDL As DownloadQueueControl = DirectCast(Parent, MainForm).ucDownloadQueue
-        Dim parentForm As MainForm = CType(Me.Parent, MainForm)
         For iCounter As Integer = 0 To lvic.Count - 1
             Dim lvi As ListViewItem = lvic.Item(iCounter)
             If htListItemArtwork.Contains(lvi) Then
@@ -223,7 +221,6 @@ Public Class AvailableArtworkControl
         ' set cursor shape
         Me.Cursor = Cursors.WaitCursor
 
-        Dim parentForm As MainForm = CType(Me.Parent, MainForm)
         Dim wsAvailableArtwork As New MelvaTec.WS.MelvaTec
         wsAvailableArtwork.Url = Constants.MelvaTecURL
         wsAvailableArtwork.Proxy = Proxy(Nothing)

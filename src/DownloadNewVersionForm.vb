@@ -74,7 +74,7 @@ Public Class DownloadNewVersionForm
 
             Dim tspRemaining As TimeSpan = Date.Now.Subtract(dtStart)
 
-            Dim dblSpeed As Double = CDbl(iBytesSoFar) / tspRemaining.TotalSeconds / CDbl(1024)
+            Dim dblSpeed As Double = iBytesSoFar / tspRemaining.TotalSeconds / 1024
 
             lblSpeed.Text = String.Format("{0:#.00} Kbyte/s", dblSpeed)
             ' A total of -1 means the server sent no length, so there is no percentage to show.

@@ -111,12 +111,12 @@ Public Class DownloadQueueControl
     ''' </summary>
     Public Function Progress(ByRef oData As Object, ByVal iBytesSoFar As Integer, ByVal bData() As Byte, ByVal iDataLength As Integer, ByVal iTotalLength As Integer) As Boolean
         Dim ddfData As DownloadData = CType(oData, DownloadData)
-        CType(oData, DownloadData).File.Write(bData, 0, iDataLength)
+        ddfData.File.Write(bData, 0, iDataLength)
         If Date.Now.Subtract(ddfData.LastUpdated).TotalMilliseconds > 500 Then
             If iTotalLength = -1 Then
                 ' A total of -1 means the length is unknown, so this column shows kilobytes
                 ' received instead, e.g. 204800 bytes gives "200.00".
-                ddfData.Item.SubItems(kColPercent).Text = String.Format("{0:#.00}", iBytesSoFar / 1024) & ""
+                ddfData.Item.SubItems(kColPercent).Text = String.Format("{0:#.00}", iBytesSoFar / 1024)
             Else
                 ' For example, 512000 of 1024000 bytes gives "50.00".
                 ddfData.Item.SubItems(kColPercent).Text = String.Format("{0:#.00}", (iBytesSoFar / iTotalLength) * 100)
@@ -201,8 +201,6 @@ Public Class DownloadQueueControl
     ''' has stopped, while a queued, running or finished one is left alone.
     ''' </summary>
     Public Sub AddItem(ByRef artwork As MelvaTecFile)
-        Dim frmMainForm As MainForm = CType(Me.Parent, MainForm)
-
         ' if this artwork already exists and hasn't failed, just leave it alone and start its download
         Dim de As DictionaryEntry
         For Each de In htListItemDownloadData
@@ -268,7 +266,6 @@ Public Class DownloadQueueControl
     ''' Goes through AddItem, so only failed or cancelled rows are restarted.
     ''' </summary>
     Private Sub btnRetry_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRetry.Click
-        Dim frmMainForm As MainForm = CType(Me.Parent, MainForm)
         Dim lvlcItems As ListView.SelectedListViewItemCollection = lvDownloadQueue.SelectedItems
         Dim lviItem As ListViewItem = Nothing
         Dim ddfData As DownloadData = Nothing

@@ -71,17 +71,7 @@ Public Class ProxyControl
         ' outside 0 to 65535 fail.
         Dim validPort = ((Not cbProxy.Checked) OrElse (cbProxy.Checked AndAlso IsNumeric(txtPort.Text) _
             AndAlso CDbl(txtPort.Text) >= IPEndPoint.MinPort AndAlso CDbl(txtPort.Text) <= IPEndPoint.MaxPort))
-        If validPort Then
-            Dim setf As New SettingsFile
-            setf.UseProxy = cbProxy.Checked
-            If cbProxy.Checked Then
-                setf.ProxyAddress = txtServer.Text
-                setf.ProxyPort = CInt(txtPort.Text)
-                setf.ProxyUsername = txtUsername.Text
-                setf.ProxyPassword = txtPassword.Text
-            End If
-        End If
-        Return CBool(validPort)
+        Return validPort
     End Function
 
     Public Overrides Sub HighlightInvalidSettings()

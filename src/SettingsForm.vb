@@ -86,7 +86,7 @@ Public Class SettingsForm
             ucDownload.SaveSettings(currentsettings)
             [Global].Settings.Save(currentsettings)
 
-            Dim o As System.Net.IWebProxy = [Global].Proxy(Nothing)
+            [Global].Proxy(Nothing)
 
             mfParent.Text = "Desktop Downloader V2.03 (" & [Global].Settings.Configuration.PublisherName & ")"
             ' Cleared before Close so OnClosing does not mark this successful save as Abort.
