@@ -286,9 +286,9 @@ Public Class AvailableArtworkControl
         End If
 
         ' sort items in listview by the click column
-        Dim lv As ListViewSorter = New ListViewSorter(e.Column, blSortDesc, alSortFuncs(e.Column), Me)
+        Dim lvsSorter As ListViewSorter = New ListViewSorter(e.Column, blSortDesc, alSortFuncs(e.Column), Me)
         ' Assigning a new sorter makes the list sort again at once.
-        lvArtwork.ListViewItemSorter = lv
+        lvArtwork.ListViewItemSorter = lvsSorter
 
         ' save the column number and sort direction of this last sort
         iPrevSortColIndex = e.Column

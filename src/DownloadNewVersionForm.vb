@@ -72,9 +72,9 @@ Public Class DownloadNewVersionForm
 
         If Date.Now.Subtract(dtLastUpdated).TotalMilliseconds > 200 Then
 
-            Dim tspRemaining As TimeSpan = Date.Now.Subtract(dtStart)
+            Dim tspElapsed As TimeSpan = Date.Now.Subtract(dtStart)
 
-            Dim dblSpeed As Double = iBytesSoFar / tspRemaining.TotalSeconds / 1024
+            Dim dblSpeed As Double = iBytesSoFar / tspElapsed.TotalSeconds / 1024
 
             lblSpeed.Text = String.Format("{0:#.00} Kbyte/s", dblSpeed)
             ' A total of -1 means the server sent no length, so there is no percentage to show.

@@ -64,11 +64,11 @@ Public Class PreviousDownloadControl
         Me.btnDownload.Enabled = False
         Me.gbContainer.Enabled = False
         Dim iReturnValue As Integer = -1
-        Dim adExtras As New MelvaTec.WS.MelvaTec
-        adExtras.Url = Constants.MelvaTecURL
-        adExtras.Proxy = [Global].Proxy(Nothing)
-        adExtras.Credentials = [Global].Credentials(Nothing)
-        adExtras.BeginPreviousArtwork([Global].Settings.Configuration.Username, [Global].Settings.Configuration.Password, Me.iHourCount, iReturnValue, AddressOf RequestDone, adExtras)
+        Dim wsPreviousArtwork As New MelvaTec.WS.MelvaTec
+        wsPreviousArtwork.Url = Constants.MelvaTecURL
+        wsPreviousArtwork.Proxy = [Global].Proxy(Nothing)
+        wsPreviousArtwork.Credentials = [Global].Credentials(Nothing)
+        wsPreviousArtwork.BeginPreviousArtwork([Global].Settings.Configuration.Username, [Global].Settings.Configuration.Password, Me.iHourCount, iReturnValue, AddressOf RequestDone, wsPreviousArtwork)
     End Sub
 
     Private Sub PreviousDownloadControl_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
@@ -85,11 +85,11 @@ Public Class PreviousDownloadControl
             Return
         End If
         Dim iReturnValue As Integer = -1
-        Dim adExtras As MelvaTec.WS.MelvaTec = CType(result.AsyncState, MelvaTec.WS.MelvaTec)
+        Dim wsPreviousArtwork As MelvaTec.WS.MelvaTec = CType(result.AsyncState, MelvaTec.WS.MelvaTec)
         ' A failed request lists nothing and leaves Refresh usable again.
         Dim adfArtwork() As MelvaTec.WS.MelvaTecFile = {}
         Try
-            adfArtwork = adExtras.EndPreviousArtwork(result, iReturnValue)
+            adfArtwork = wsPreviousArtwork.EndPreviousArtwork(result, iReturnValue)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try

@@ -23,8 +23,8 @@ Public Class Settings
         Try
             ' Using closes the file also when it cannot be read, so a later Save can write it.
             Using sr As New StreamReader("Config.xml")
-                Dim dd As New XmlSerializer(GetType(SettingsFile))
-                fSettings = CType(dd.Deserialize(sr), SettingsFile)
+                Dim ser As New XmlSerializer(GetType(SettingsFile))
+                fSettings = CType(ser.Deserialize(sr), SettingsFile)
             End Using
             fValid = True
         Catch
