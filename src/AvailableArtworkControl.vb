@@ -171,7 +171,7 @@ Public Class AvailableArtworkControl
     Private Sub txtEdit_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtEdit.KeyPress
         ' handle the entry in the name edit box
         Dim chr As Integer = Asc(e.KeyChar)
-        If chr = 13 Then
+        If chr = Keys.Enter Then
             ' if Enter is pressed, store the new name in this datum ...
             Dim lvi As ListViewItem = lvArtwork.GetItemAt(txtEdit.Left + 2, txtEdit.Top - lvArtwork.Top + 2)
 
@@ -191,7 +191,7 @@ Public Class AvailableArtworkControl
         End If
 
         ' if Esc is pressed, dismiss the edit box
-        If chr = 27 Then
+        If chr = Keys.Escape Then
             txtEdit.Visible = False
         End If
     End Sub

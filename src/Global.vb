@@ -7,7 +7,7 @@ Public Class [Global]
     Private fSettings As Settings
 
     Private Sub New()
-        fSettings = New Settings("Config.xml")
+        fSettings = New Settings(Constants.ConfigPath)
     End Sub
 
     Private Shared fInstance As [Global]

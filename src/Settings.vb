@@ -22,7 +22,7 @@ Public Class Settings
     Public Sub Load()
         Try
             ' Using closes the file also when it cannot be read, so a later Save can write it.
-            Using sr As New StreamReader("Config.xml")
+            Using sr As New StreamReader(fPath)
                 Dim ser As New XmlSerializer(GetType(SettingsFile))
                 fSettings = CType(ser.Deserialize(sr), SettingsFile)
             End Using
@@ -40,7 +40,7 @@ Public Class Settings
     Public Sub Save(Optional ByVal settings As SettingsFile = Nothing)
         If IsNothing(settings) Then settings = fSettings
         Dim ser As New XmlSerializer(settings.GetType)
-        Dim wr As New StreamWriter("Config.xml")
+        Dim wr As New StreamWriter(fPath)
         ser.Serialize(wr, settings)
         wr.Close()
         fSettings = settings
