@@ -13,7 +13,9 @@ Public Class ArtworkDetails
         Me.ucAvailableArtwork = available
     End Sub
 
-    Private Sub ArtworkDetails_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    ' The requests start once the window is shown: Mono records the window's thread only after Load,
+    ' and an answer that came before that would not be handed to it.
+    Private Sub ArtworkDetails_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         Me.Text = Artwork.Source & " (" & Artwork.ProductType & ")"
 
         'Request to the web service the artwork's details.
@@ -42,7 +44,7 @@ Public Class ArtworkDetails
         ' The answer comes on a pool thread; the list is filled on the window's own thread, and
         ' dropped once the window is closed.
         If Me.InvokeRequired Then
-            If Not Me.IsDisposed Then Me.Invoke(New AsyncCallback(AddressOf HandleDetails), state)
+            If Me.IsHandleCreated Then Me.Invoke(New AsyncCallback(AddressOf HandleDetails), state)
             Return
         End If
         'Unpacking artwork information

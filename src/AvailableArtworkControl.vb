@@ -235,7 +235,7 @@ Public Class AvailableArtworkControl
         ' The answer comes on a pool thread; the list is filled on the control's own thread, and
         ' dropped once the window is closed.
         If Me.InvokeRequired Then
-            If Not Me.IsDisposed Then Me.Invoke(New AsyncCallback(AddressOf RequestDone), result)
+            If Me.IsHandleCreated Then Me.Invoke(New AsyncCallback(AddressOf RequestDone), result)
             Return
         End If
         Dim iMaxResults As Integer = -1
@@ -301,7 +301,7 @@ Public Class AvailableArtworkControl
         ' The answer comes on a pool thread; the row is changed on the control's own thread, and
         ' the answer dropped once the window is closed.
         If Me.InvokeRequired Then
-            If Not Me.IsDisposed Then Me.Invoke(New AsyncCallback(AddressOf NameOverridden), result)
+            If Me.IsHandleCreated Then Me.Invoke(New AsyncCallback(AddressOf NameOverridden), result)
             Return
         End If
         Dim nod As NameOverrideData = DirectCast(result.AsyncState, NameOverrideData)

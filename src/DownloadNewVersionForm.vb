@@ -25,7 +25,9 @@ Public Class DownloadNewVersionForm
     Private sTargetFile As String
     Private dtLastUpdated As Date
 
-    Private Sub DownloadNewVersionForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    ' The download starts once the window is shown: Mono records the window's thread only after
+    ' Load, and a transfer that began before that would not be handed to it.
+    Private Sub DownloadNewVersionForm_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         Call SetupForm()
         sTargetFile = [Global].Settings.Configuration.LocalPath + "\" + avVersion.LocalFilename
         strmFile = New FileStream(sTargetFile, FileMode.Create)

@@ -118,6 +118,12 @@ Public Class DownloadQueue
     Private Sub WriteCallback( _
                 ByVal result As IAsyncResult)
 
+        ' An answer that is there at once calls back on the caller's thread; the transfer is moved to
+        ' the pool so that it never runs on, and blocks, the window's thread.
+        If Not Thread.CurrentThread.IsThreadPoolThread Then
+            ThreadPool.QueueUserWorkItem(Sub() WriteCallback(result))
+            Return
+        End If
         Dim qi As QueueInfo = Nothing
         Dim wresp As WebResponse = Nothing
         Dim strmResponse As Stream = Nothing

@@ -81,7 +81,7 @@ Public Class PreviousDownloadControl
         ' The answer comes on a pool thread; the list is filled on the control's own thread, and
         ' dropped once the window is closed.
         If Me.InvokeRequired Then
-            If Not Me.IsDisposed Then Me.Invoke(New AsyncCallback(AddressOf RequestDone), result)
+            If Me.IsHandleCreated Then Me.Invoke(New AsyncCallback(AddressOf RequestDone), result)
             Return
         End If
         Dim iReturnValue As Integer = -1

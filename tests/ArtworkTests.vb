@@ -14,8 +14,7 @@ Public Class ArtworkTests
             .txtPassword.Text = sPassword
             .cbCollected.Checked = blCollected
             .cbSameSource.Checked = blSameSource
-            .btnSearch.PerformClick()
-            Assert.False(.lvArtwork.Enabled)
+            Assert.True(DisabledBy(.lvArtwork, AddressOf .btnSearch.PerformClick))
             Assert.True(Pump(Function() .lvArtwork.Enabled))
             Return Column(.lvArtwork, 1)
         End With
@@ -154,6 +153,28 @@ Public Class ArtworkTests
     End Sub
 
     <Fact>
+    Public Sub AnswersThatComeWhileAWindowStillLoadsReachItOnItsOwnThread()
+        Dim mf As MainForm = OpenMain(1)
+        ' Mono records a window's thread only once Load has run; on a busy machine the answers to
+        ' what a window asks for can come before that.
+        Dim fnSlowLoad As Action(Of Form) = Sub(frm) AddHandler frm.Load, Sub() Threading.Thread.Sleep(1000)
+        Dim frmDetails As New ArtworkDetails(New MelvaTec.WS.MelvaTecFile With {.Source = "Summit Motors", .ArtworkId = "B2001",
+                                             .ProductType = "Display Ad", .PreviewURL = "http://127.0.0.1:8732/files/landscape.png"}, mf.ucAvailableArtwork)
+        fnSlowLoad(frmDetails)
+        frmDetails.Show()
+        Assert.True(Pump(Function() frmDetails.lvDetails.Items.Count = 1 AndAlso frmDetails.pbPreview.Image IsNot Nothing))
+        frmDetails.Close()
+        Dim frmUpdate As New DownloadNewVersionForm(mf, New Version.WS.Version With {.Name = "DesktopDownloader V2.20",
+                                                    .URL = "http://127.0.0.1:8732/files/DesktopDownloaderSetup220.msi", .LocalFilename = "setup.msi"}, False)
+        fnSlowLoad(frmUpdate)
+        ' Mono refuses the hand-off of the finished file, which ends it in an error.
+        WhenReady(Function() frmUpdate.btnRetry.Visible, AddressOf frmUpdate.Close)
+        frmUpdate.ShowDialog(mf)
+        Rethrow()
+        Assert.Equal(File.ReadAllBytes(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "files", "DesktopDownloaderSetup220.msi")), File.ReadAllBytes("setup.msi"))
+    End Sub
+
+    <Fact>
     Public Sub RenamingTheLocalFilenameTellsTheServiceAndLaterDownloadsUseIt()
         Dim mf As MainForm = OpenMain(1)
         Dim uc As AvailableArtworkControl = mf.ucAvailableArtwork
@@ -240,8 +261,7 @@ Public Class ArtworkTests
         Assert.NotNull(FailureMessage(AddressOf uc1.btnRefresh.PerformClick))
         Assert.True(Pump(Function() uc1.btnRefresh.Enabled))
         Assert.Empty(uc1.lvOldArtwork.Items)
-        uc1.btnRefresh.PerformClick()
-        Assert.False(uc1.btnRefresh.Enabled)
+        Assert.True(DisabledBy(uc1.btnRefresh, AddressOf uc1.btnRefresh.PerformClick))
         Assert.True(Pump(Function() uc1.btnRefresh.Enabled))
         uc1.lvOldArtwork.Items.Cast(Of ListViewItem)().First(Function(lvi) lvi.SubItems(1).Text = "A0901").Selected = True
         uc1.btnDownload.PerformClick()

@@ -50,6 +50,19 @@ Public Module TestHost
     End Function
 
     ''' <summary>
+    ''' Runs action and tells whether ctl was disabled meanwhile; an answer that comes before action
+    ''' returns has enabled it again.
+    ''' </summary>
+    Public Function DisabledBy(ByVal ctl As Control, ByVal action As Action) As Boolean
+        Dim blDisabled As Boolean = False
+        Dim ehEnabled As EventHandler = Sub() blDisabled = blDisabled OrElse Not ctl.Enabled
+        AddHandler ctl.EnabledChanged, ehEnabled
+        action()
+        RemoveHandler ctl.EnabledChanged, ehEnabled
+        Return blDisabled
+    End Function
+
+    ''' <summary>
     ''' Runs action once inside whatever modal loop is running, as soon as fnReady is True. A
     ''' failure closes every open window so that the loop ends, and Rethrow raises it in the test.
     ''' </summary>
